@@ -20,6 +20,11 @@ Public Class Form1
             Return
         End If
 
+        If Not File.Exists(TextBox1.Text) Then
+            MessageBox.Show("文件不存在！")
+            Return
+        End If
+
         If TextBox2.Text.Length = 0 Then
             MessageBox.Show("请输入关键词！")
             Return
@@ -34,8 +39,8 @@ Public Class Form1
             ' An empty keyword, as from "a||b" or a trailing "|", matches every line.
             Dim strArray As String() = Split(keywords, "|")
             Dim saveFileName As String = SaveFileDialog1.FileName
-            ' Only an exact, case-sensitive match of the two path strings is rejected.
-            If saveFileName.Equals(TextBox1.Text) Then
+            ' The two full paths are compared ignoring case, as Windows names files.
+            If String.Equals(Path.GetFullPath(saveFileName), Path.GetFullPath(TextBox1.Text), StringComparison.OrdinalIgnoreCase) Then
                 MessageBox.Show("源文件不能与保存的文件相同")
                 Return
             End If

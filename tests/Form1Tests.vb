@@ -99,6 +99,14 @@ Public Class Form1Tests
         form.Controls("TextBox2").Text = "apple"
         Assert.Equal("源文件不能与保存的文件相同", Click("queryBtn", file).Last())
         Assert.Equal({"apple"}, IO.File.ReadAllLines(file))
+        form.Controls("TextBox1").Text = Path.Combine(dir, ".", "source.txt")
+        Assert.Equal("源文件不能与保存的文件相同", Click("queryBtn", file).Last())
+        Assert.Equal({"apple"}, IO.File.ReadAllLines(file))
+
+        IO.File.WriteAllLines(saved, {"kept"})
+        form.Controls("TextBox1").Text = Path.Combine(dir, "missing.txt")
+        Assert.Equal({"文件不存在！"}, Click("queryBtn", saved))
+        Assert.Equal({"kept"}, IO.File.ReadAllLines(saved))
     End Sub
 
     <Fact>
