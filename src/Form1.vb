@@ -36,8 +36,8 @@ Public Class Form1
         SaveFileDialog1.FilterIndex = 2
         SaveFileDialog1.RestoreDirectory = True
         If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
-            ' An empty keyword, as from "a||b" or a trailing "|", matches every line.
-            Dim strArray As String() = Split(keywords, "|")
+            ' Empty keywords, as from "a||b" or a trailing "|", are dropped.
+            Dim strArray As String() = keywords.Split(New String() {"|"}, StringSplitOptions.RemoveEmptyEntries)
             Dim saveFileName As String = SaveFileDialog1.FileName
             ' The two full paths are compared ignoring case, as Windows names files.
             If String.Equals(Path.GetFullPath(saveFileName), Path.GetFullPath(TextBox1.Text), StringComparison.OrdinalIgnoreCase) Then
