@@ -47,23 +47,27 @@ Public Class Form1
             '输出打开
             Dim outFile As StreamWriter = My.Computer.FileSystem.OpenTextFileWriter(saveFileName, False) '写的文件流---写的文件,False表示重写
             If Not (outFile Is Nothing) Then
-                Dim encoding As System.Text.Encoding = getFileEnCoding(fileName)
-                Dim fileReader As System.IO.StreamReader = My.Computer.FileSystem.OpenTextFileReader(fileName, encoding)
-                Dim stringReader = fileReader.ReadLine()
-                Do Until stringReader Is Nothing
-                    stringReader = encode(stringReader)
-                    ' A line is written once even when several keywords match; Contains is
-                    ' case-sensitive.
-                    For i = 0 To strArray.Length - 1
-                        If stringReader.Contains(strArray(i)) Then
-                            outFile.WriteLine(stringReader)
-                            Exit For
-                        End If
-                    Next
-                    stringReader = fileReader.ReadLine()
-                Loop
-                outFile.Close()
-                fileReader.Close()
+                Dim fileReader As System.IO.StreamReader = Nothing
+                Try
+                    Dim encoding As System.Text.Encoding = getFileEnCoding(fileName)
+                    fileReader = My.Computer.FileSystem.OpenTextFileReader(fileName, encoding)
+                    Dim stringReader = fileReader.ReadLine()
+                    Do Until stringReader Is Nothing
+                        stringReader = encode(stringReader)
+                        ' A line is written once even when several keywords match; Contains is
+                        ' case-sensitive.
+                        For i = 0 To strArray.Length - 1
+                            If stringReader.Contains(strArray(i)) Then
+                                outFile.WriteLine(stringReader)
+                                Exit For
+                            End If
+                        Next
+                        stringReader = fileReader.ReadLine()
+                    Loop
+                Finally
+                    outFile.Close()
+                    If Not (fileReader Is Nothing) Then fileReader.Close()
+                End Try
                 MessageBox.Show("提取成功。文件：" + saveFileName)
             End If
         End If
