@@ -51,18 +51,18 @@ Public Class Form1
                 Try
                     Dim encoding As System.Text.Encoding = getFileEnCoding(fileName)
                     fileReader = My.Computer.FileSystem.OpenTextFileReader(fileName, encoding)
-                    Dim stringReader = fileReader.ReadLine()
-                    Do Until stringReader Is Nothing
-                        stringReader = encode(stringReader)
+                    Dim line = fileReader.ReadLine()
+                    Do Until line Is Nothing
+                        line = encode(line)
                         ' A line is written once even when several keywords match; Contains is
                         ' case-sensitive.
                         For i = 0 To strArray.Length - 1
-                            If stringReader.Contains(strArray(i)) Then
-                                outFile.WriteLine(stringReader)
+                            If line.Contains(strArray(i)) Then
+                                outFile.WriteLine(line)
                                 Exit For
                             End If
                         Next
-                        stringReader = fileReader.ReadLine()
+                        line = fileReader.ReadLine()
                     Loop
                 Finally
                     outFile.Close()
